@@ -1,7 +1,7 @@
 Imports System.IO
 Imports System.Security.Cryptography
 Imports System.Text
-Module CodeFileFunctions
+Public Module CodeFileFunctions
     Public Function Encrypt(plainText As String) As String
 
         Dim PasswordKey As String = "YOUR_PASSWORD_KEY_HERE"
