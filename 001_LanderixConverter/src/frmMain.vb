@@ -207,7 +207,7 @@ Err_:
 
 
         LblAppInfo.Text = My.Application.Info.ProductName & " converts .rsh files to encrypted .rshx files. " & vbNewLine & "Important: Unencrypted .rsh files are depricated and need to be converted before using Landerix version 2.14.20.0107!"
-        LblInfo.Text = "Backups will be stored in " & strDir & "\RSHBackup\%Date%-%Time%\"
+        LblInfo.Text = "Backups will be stored in " & strDir & "\RSHBackups\%Date%-%Time%\"
     End Sub
 
     Private Sub BackupFiles()
