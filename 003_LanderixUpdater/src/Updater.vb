@@ -139,7 +139,7 @@ Module Updater
         For Each f As String In IO.Directory.GetFiles(strTempPath, "*.*", IO.SearchOption.TopDirectoryOnly)
 
             ' Everything else in the Update folder, including the package, is deleted.
-            If Not f = strTempPath & "\LanderixUpdater.exe" Then
+            If Not IO.Path.GetFileName(f) = "LanderixUpdater.exe" Then
                 IO.File.Delete(f)
             End If
 
