@@ -17,7 +17,7 @@ export HOME="$strResults/home" PATH="$PWD/stubs:$PATH"
 mkdir -p "$HOME"
 intPassed=0
 intFailed=0
-for strTests in */tests/bin/Release/net48/*.Tests.dll; do
+for strTests in */tests/bin/Release/net48/*.Tests.exe; do
     [ -e "$strTests" ] || continue
     strXml="$strResults/$(basename "$strTests").xml"
     timeout 900 xvfb-run -a mono "$strRunner" "$strTests" -noshadow -parallel none -xml "$strXml"

@@ -109,12 +109,10 @@ Public Class frmMainTests
     <Fact>
     Public Sub CancelStopsAfterTheCurrentFileAndTheNextConvertSearchesAgain()
         Call Browse(strDir)
-        Dim tmrCancel As New Timer With {.Interval = 1}
-        AddHandler tmrCancel.Tick, Sub()
-                                       Call tmrCancel.Stop()
-                                       Call frm.BtnCancel.PerformClick()
-                                   End Sub
-        Call tmrCancel.Start()
+        ' The user clicks Cancel while the first file is processed.
+        AddHandler frm.tsProgress.TextChanged, Sub()
+                                                   If frm.tsProgress.Text = "Processing file 1/2" Then Call frm.BtnCancel.PerformClick()
+                                               End Sub
         Call Answer("OK")
         Call frm.btnConvert.PerformClick()
         Assert.Contains("Conversion cancelled!", LogText())
