@@ -96,7 +96,7 @@ Public Class frmMain
 
         Dim tabStop As New TabStopSorter(Me)
         tsVersion.Text = "Version " + Application.ProductVersion
-        lblCreated.Text = "created " + RetrieveLinkerTimestamp(Process.GetCurrentProcess.MainModule.FileName).ToString("dd.MM.yyyy @ HH:mm")
+        lblCreated.Text = "created " + RetrieveLinkerTimestamp(Application.ExecutablePath).ToString("dd.MM.yyyy @ HH:mm")
         Me.Text = My.Application.Info.Title
 
         LvLog.Columns(0).Width = LvLog.Width - 30
@@ -231,7 +231,7 @@ Public Class frmMain
 
             ' create process for starting 7Zip
             Dim p As New Process
-            p.StartInfo.FileName = """" & txt7zip.Text & """"
+            p.StartInfo.FileName = txt7zip.Text
             p.StartInfo.UseShellExecute = False
             p.EnableRaisingEvents = True
             If chkVisible.Checked = False Then
