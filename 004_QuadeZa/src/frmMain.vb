@@ -347,7 +347,7 @@ Public Class frmMain
             Timer1.Stop()
             ' No prompt on Windows shutdown, so the app does not hold up the shutdown.
             If e.CloseReason <> CloseReason.WindowsShutDown Then
-                If MsgBox("Do you really want to exit " & My.Application.Info.ProductName & "?", MsgBoxStyle.YesNo Or MsgBoxStyle.Question, My.Application.Info.Title) = MsgBoxResult.No Then e.Cancel = True
+                If MsgBox("Do you really want to exit " & My.Application.Info.ProductName & "?", MsgBoxStyle.YesNo Or MsgBoxStyle.Question, My.Application.Info.Title) = MsgBoxResult.No Then e.Cancel = True : Timer1.Start()
             End If
         End If
     End Sub

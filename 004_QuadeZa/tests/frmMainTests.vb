@@ -242,6 +242,17 @@ Public Class frmMainTests
         Assert.Equal("Do you really want to exit QuadeZa?", Messages.Last())
         Assert.True(frm.Visible)
         Assert.Equal(strProject, XDocument.Load(strConfig).Root.Element("Project").Value)
+
+        ' The window stays open, so 'Last backup' goes on following the archive (Timer1, every 10 s).
+        Dim strArchive As String = Path.Combine(strBackup, "Daily.7z")
+        Call Directory.CreateDirectory(strBackup)
+        File.WriteAllText(strArchive, "archive")
+        For i As Integer = 1 To 150
+            If frm.lblLastBackup.Text <> "" Then Exit For
+            Call Application.DoEvents()
+            Threading.Thread.Sleep(100)
+        Next
+        Assert.Equal("Last backup: " & CStr(File.GetLastWriteTime(strArchive)), frm.lblLastBackup.Text)
     End Sub
 
     <Fact>
