@@ -14,7 +14,7 @@ Public Class frmMain
 
             For Each fl In .GetFiles(dir)
 
-                If Path.GetExtension(fl) = ".rsh" Then
+                If LCase(Path.GetExtension(fl)) = ".rsh" Then
                     cnt += 1
 
                     tsProgress.Text = $"Item {cnt}"
@@ -112,6 +112,7 @@ Err_:
         Dim LinesList As New ArrayList
 
         Dim strFilename As String
+        Dim bolExists As Boolean
         Dim lngCtr As Integer = 0
 
         For Each fls In lvFiles.Items
@@ -149,7 +150,8 @@ Err_:
 
                     strFilename = fl & "x"
 
-                    If System.IO.File.Exists(strFilename) Then
+                    bolExists = System.IO.File.Exists(strFilename)
+                    If bolExists Then
                         lvFiles.Items.Add("File " & strFilename & " already exists")
                         lvFiles.Refresh()
                     Else
@@ -167,7 +169,7 @@ Err_:
                     End If
                     lvFiles.TopIndex = lvFiles.Items.Count - 1
 
-                    If ChkDelFiles.Checked Then
+                    If ChkDelFiles.Checked And Not bolExists Then
                         lvFiles.Items.Add("--> Deleting " & fl.ToString)
                         Call lvFiles.Refresh()
 

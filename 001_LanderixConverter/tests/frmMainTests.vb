@@ -77,7 +77,7 @@ Public Class frmMainTests
     End Sub
 
     <Fact>
-    Public Sub ConvertKeepsAnExistingRshxAndTheRshWhenDeleteIsOff()
+    Public Sub ConvertKeepsAnExistingRshxAndItsRsh()
         File.WriteAllText(Path.Combine(strDir, "a.rshx"), "old")
         frm.ChkDelFiles.Checked = False
         Call Browse(strDir)
@@ -87,6 +87,13 @@ Public Class frmMainTests
         Assert.Equal("old", File.ReadAllText(Path.Combine(strDir, "a.rshx")))
         Assert.True(File.Exists(Path.Combine(strDir, "a.rsh")))
         Assert.True(File.Exists(Path.Combine(strDir, "sub", "b.rshx")))
+
+        ' With delete on, a .rsh that was not written to its .rshx stays.
+        frm.ChkDelFiles.Checked = True
+        Call Browse(strDir)
+        Call Answer("OK")
+        Call frm.btnConvert.PerformClick()
+        Assert.True(File.Exists(Path.Combine(strDir, "a.rsh")))
     End Sub
 
     <Fact>
