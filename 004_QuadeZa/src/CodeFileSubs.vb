@@ -208,9 +208,8 @@ Fehler:
         Dim secondsSince1970 As Integer = BitConverter.ToInt32(b, i + 8)
         Dim dt As New DateTime(1970, 1, 1, 0, 0, 0)
         dt = dt.AddSeconds(secondsSince1970)
-        ' Only the whole hours of the local offset are added, so a +05:30 zone shifts the time by
-        ' 5 hours.
-        dt = dt.AddHours(TimeZone.CurrentTimeZone.GetUtcOffset(dt).Hours)
+        ' The whole local offset is added, so a +05:30 zone shifts the time by 5.5 hours.
+        dt = dt.AddHours(TimeZone.CurrentTimeZone.GetUtcOffset(dt).TotalHours)
         Return dt
     End Function
 

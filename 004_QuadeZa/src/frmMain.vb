@@ -325,7 +325,7 @@ Public Class frmMain
         ' task name and config path so they cannot break the quoting of /tn and /tr. /f replaces a
         ' task of the same name. The task runs the exe with "-autorun|" plus the config path,
         ' which frmMain_Load splits at "|".
-        strArguments = "/create /tn """ & My.Application.Info.ProductName & "\" & Replace(txtTaskName.Text, """", "") & """ /sc Daily /f /tr ""'" & My.Application.Info.DirectoryPath & "\" & My.Application.Info.AssemblyName & ".exe'""-autorun|" & Replace(ssFile.Text, """", "") & """"""
+        strArguments = "/create /tn """ & My.Application.Info.ProductName & "\" & Replace(txtTaskName.Text, """", "") & """ /sc Daily /f /tr ""'" & My.Application.Info.DirectoryPath & "\" & My.Application.Info.AssemblyName & ".exe'-autorun|" & Replace(ssFile.Text, """", "") & """"
         psi.FileName = "schtasks.exe"
         psi.Arguments = strArguments
         psi.WindowStyle = ProcessWindowStyle.Hidden

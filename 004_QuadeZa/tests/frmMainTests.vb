@@ -199,7 +199,7 @@ Public Class frmMainTests
 
     <Fact>
     Public Sub ScheduleCreatesTheDailyAutorunTask()
-        Dim strProject As String = Path.Combine(strDir, "p.config")
+        Dim strProject As String = Path.Combine(strDir, "nightly project.config")
         Dim strTasks As String = Path.Combine(Environment.GetEnvironmentVariable("HOME"), ".schtasks")
         Call StartWithProject()
         frm.txtTaskName.Text = "Nightly " & Path.GetFileName(strDir)
