@@ -183,6 +183,7 @@ L5:
                     ' Countdown auslösen, um das Programm zu beenden
                     intSeconds = 3
                     frmMain.Timer1.Start()
+                    archive.Dispose()
                     Exit Sub
 
                 End If
@@ -198,6 +199,7 @@ L5:
             frmMain.LBUpdate.TopIndex = frmMain.LBUpdate.Items.Count - 1
 
             MessageBox.Show(Err.Description, My.Application.Info.Title, MessageBoxButtons.OKCancel, MessageBoxIcon.Error)
+            archive.Dispose()
 
             ' Countdown auslösen, um das Programm zu beenden
             intSeconds = 11
