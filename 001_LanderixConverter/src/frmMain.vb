@@ -39,7 +39,7 @@ Err_:
         lbLog.TopIndex = lbLog.Items.Count - 1
     End Sub
 
-    Private Sub btnBrows_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnBrowse.Click
+    Private Sub btnBrowse_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnBrowse.Click
 
         'Make a folder browser dialog.
         Dim fld_dialog As New FolderBrowserDialog
