@@ -91,8 +91,9 @@ Module Updater
         frmMain.pb.PerformStep()
         frmMain.lblPercent.Text = (Int(100 * frmMain.pb.Value / frmMain.pb.Maximum)) & "%"
 
-        ' From here on, any error jumps to L5, including an entry path rejected by GetEntryPath.
-        On Error GoTo L5
+        ' From here on, any error jumps to UpdateError, including an entry path rejected by
+        ' GetEntryPath.
+        On Error GoTo UpdateError
 
         ' Go through update files
         Dim entry As IO.Compression.ZipArchiveEntry
@@ -166,7 +167,7 @@ Module Updater
 
         Exit Sub
 
-L5:
+UpdateError:
         ' A locked file is recognised only by its name appearing in the error text.
         If Err.Description.Contains("Landerix Help.pdf") Then
 
