@@ -119,7 +119,7 @@ Fehler:
                     s.FileName = "QuadeZa.config"
                 Else
                     Dim oFile As New IO.FileInfo(File)
-                    s.InitialDirectory = (New IO.FileInfo(File)).DirectoryName
+                    s.InitialDirectory = oFile.DirectoryName
                     s.FileName = oFile.Name
                 End If
 

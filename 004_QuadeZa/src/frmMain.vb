@@ -315,7 +315,7 @@ Public Class frmMain
     End Sub
 
     Private Sub tsSchedule_ButtonClick(sender As Object, e As EventArgs) Handles tsSchedule.ButtonClick
-        Dim p As Process = Process.Start("taskschd.msc", "\QuadeZa")
+        Process.Start("taskschd.msc", "\QuadeZa")
     End Sub
 
     Private Sub tsScheduler_Click(sender As Object, e As EventArgs) Handles tsScheduler.Click
@@ -332,7 +332,7 @@ Public Class frmMain
         Process.Start(psi)
         WriteLog("Scheduling " & txtTaskName.Text)
 
-        Dim p As Process = Process.Start("taskschd.msc", "\QuadeZa")
+        Process.Start("taskschd.msc", "\QuadeZa")
     End Sub
 
     Private Sub frmMain_FormClosing(sender As Object, e As FormClosingEventArgs) Handles MyBase.FormClosing
